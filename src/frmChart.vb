@@ -25,6 +25,7 @@ Public Class frmChart
     Dim listT() As PointPairList
     Dim AnnTag As UShort = 0
     Dim CurveListIndex As UShort = 0
+    Dim TimeScale As UInteger = 1
 
     ''' <summary>
     ''' Handlers are added after InitializeComponent, once zgControl exists.
@@ -325,6 +326,7 @@ Public Class frmChart
         ReDim bOn(frmOpenFiles.clstOpenFiles.CheckedItems.Count - 1)
         ReDim delta(frmOpenFiles.clstOpenFiles.CheckedItems.Count - 1)
         ReDim Preserve MoveXOffset(frmOpenFiles.clstOpenFiles.CheckedItems.Count - 1)
+        ReDim dtFile(frmOpenFiles.clstOpenFiles.CheckedItems.Count - 1)
 
         Dim LineColor As Color = Nothing
         Dim PressColor As Color = Nothing
@@ -352,7 +354,7 @@ Public Class frmChart
         Next
 
         'Set up time delta
-        Dim TimeScale As UInteger = 1                                   'Delta in seconds
+        TimeScale = 1                                                   'Delta in seconds
         If My.Settings.myTimeUnits = 0 Or bDateSelected = True Then
             TimeScale = 1 'seconds                                       'Used when scaling the spacing of the delta for multiple data files
             DeltaFormat = "#0"
@@ -440,6 +442,7 @@ Public Class frmChart
                 End If
             End If
 
+            dtFile(l) = DT0.File
             lblMessage.Text = "Reading file: " & DT0.File & ", please wait..."
             lblMessage.Refresh()
 
@@ -753,7 +756,154 @@ Public Class frmChart
                 End If
             End If
         End If
+        ' A drag of a comment is not also a ZedGraph zoom or pan.
+        Return _isDragging
+    End Function
 
+    ''' <summary>
+    ''' During a drag that MouseDownEvent started, a text and the tail of its arrow follow the mouse
+    ''' while the arrowhead stays on its point, or an arrowhead moves to the point of curve
+    ''' CurveIndex nearest the mouse, and its text follows that point. Otherwise the delta marker
+    ''' moves to the mouse's X, and the hand shows over a comment. True keeps ZedGraph from acting
+    ''' on the same move.
+    ''' </summary>
+    Private Function MouseMoveEvent(ByVal sender As ZedGraphControl, ByVal e As MouseEventArgs) As Boolean
+        Dim pane As GraphPane = zgControl.GraphPane
+        Dim mx, mx2, my, my2 As Double
+        pane.ReverseTransform(New PointF(e.X, e.Y), mx, mx2, my, my2)
+        If _isDragging Then
+            If ObjType = "Text" Then
+                Dim arrow As GraphObj = pane.GraphObjList(ObjectIndex + 1)
+                Dim ystart As Double = MouseYstart
+                If arrow.Location.CoordinateFrame = CoordType.AxisXY2Scale Then
+                    my = my2
+                    ystart = MouseY2start
+                End If
+                pane.GraphObjList(ObjectIndex).Location.X = mx
+                pane.GraphObjList(ObjectIndex).Location.Y = my
+                arrow.Location.X = mx
+                arrow.Location.Y = my
+                arrow.Location.Width = ArrowWstart - (mx - MouseXstart)
+                arrow.Location.Height = ArrowHstart - (my - ystart)
+            ElseIf ObjType = "Arrow" Then
+                Dim curve As CurveItem = pane.CurveList(CurveIndex)
+                Dim iPt As Integer = 0
+                For n As Integer = 1 To curve.NPts - 1
+                    If Math.Abs(curve.Points(n).X - mx) < Math.Abs(curve.Points(iPt).X - mx) Then iPt = n
+                Next
+                Dim arrow As GraphObj = pane.GraphObjList(ObjectIndex)
+                arrow.Location.Width = curve.Points(iPt).X - arrow.Location.X
+                arrow.Location.Height = curve.Points(iPt).Y - arrow.Location.Y
+                Dim txt As TextObj = pane.GraphObjList(ObjectIndex - 1)
+                Dim tag() As String = txt.Tag.Split(".")
+                txt.Text = CommentText(curve, iPt, CommentOf(txt), tag(1))
+                txt.Tag = tag(0) & "." & tag(1) & "." & PointDelta(curve, iPt)
+            End If
+            zgControl.Refresh()
+            Return True
+        End If
+        If pane.GraphObjList.Count > 0 AndAlso TypeOf pane.GraphObjList(0) Is LineObj AndAlso pane.Chart.Rect.Contains(e.Location) Then
+            pane.GraphObjList(0).Location.X = mx
+            pane.GraphObjList(0).Location.Y = pane.YAxis.Scale.Min
+            pane.GraphObjList(0).Location.Height = pane.YAxis.Scale.Max - pane.YAxis.Scale.Min
+            zgControl.Invalidate()
+        End If
+        Dim ind As Integer = zgControl.MouseOverObject(New PointF(e.X, e.Y))
+        If ind > 0 AndAlso (TypeOf pane.GraphObjList(ind) Is TextObj Or TypeOf pane.GraphObjList(ind) Is ArrowObj) Then
+            zgControl.Cursor = Cursors.Hand
+            Return True
+        End If
+        Return False
+    End Function
+
+    Private Function MyPointValueEvent(ByVal sender As ZedGraphControl, ByVal pane As GraphPane, ByVal curve As CurveItem, ByVal iPt As Integer) As String
+        Return curve.Label.Text & ": " & PointValue(curve, iPt) & vbCrLf & "Time: " & curve.Points(iPt).X.ToString(DeltaFormat)
+    End Function
+
+    ''' <summary>
+    ''' A double-click near a point of a curve asks for a comment on that point and puts it a tenth
+    ''' of the axis span above the point.
+    ''' </summary>
+    Private Sub mouse_dblCLK(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Dim pane As GraphPane = zgControl.GraphPane
+        Dim curve As CurveItem = Nothing
+        Dim iPt As Integer
+        If Not pane.FindNearestPoint(e.Location, curve, iPt) Then Exit Sub
+        Dim cmt As String = ""
+        Dim fmt As UShort = 0
+        If Not AskComment(curve, iPt, cmt, fmt) Then Exit Sub
+        Dim span As Double = pane.YAxis.Scale.Max - pane.YAxis.Scale.Min
+        If curve.IsY2Axis Then span = pane.Y2Axis.Scale.Max - pane.Y2Axis.Scale.Min
+        AddComment(curve, iPt, cmt, fmt, curve.Points(iPt).X, curve.Points(iPt).Y + span / 10)
+        zgControl.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Shows frmComment near the mouse for point iPt of curve, starting from cmt and fmt. Save gives
+    ''' True with the new comment and format in cmt and fmt; Cancel gives False.
+    ''' </summary>
+    Private Function AskComment(ByVal curve As CurveItem, ByVal iPt As Integer, ByRef cmt As String, ByRef fmt As UShort) As Boolean
+        Using frm As New frmComment
+            frm.lblPointInfo.Text = MyPointValueEvent(zgControl, zgControl.GraphPane, curve, iPt)
+            frm.cboComment.Text = cmt
+            frm.cmtFmt = fmt
+            frm.Location = Control.MousePosition
+            If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return False
+            cmt = frm.cboComment.Text
+            fmt = frm.cmtFmt
+        End Using
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Adds a comment as a text at x, y followed by its arrow to point iPt of curve, both in the Y
+    ''' or Y2 axis frame of the curve. The text's Tag is the curve's Tag, the format and the delta,
+    ''' joined by dots, as SaveAnnotationComments reads it.
+    ''' </summary>
+    Private Sub AddComment(ByVal curve As CurveItem, ByVal iPt As Integer, ByVal cmt As String, ByVal fmt As UShort, ByVal x As Double, ByVal y As Double)
+        Dim frame As CoordType = CoordType.AxisXYScale
+        If curve.IsY2Axis Then frame = CoordType.AxisXY2Scale
+        Dim txt As New TextObj(CommentText(curve, iPt, cmt, fmt), x, y, frame, AlignH.Center, AlignV.Bottom)
+        Dim style As String = My.Settings.myAnnFontType
+        txt.FontSpec = New FontSpec(My.Settings.myAnnFontName, My.Settings.myAnnFontSize, Color.Black, style.Contains("Bold"), style.Contains("Italic"), style.Contains("Underline"))
+        txt.Tag = curve.Tag & "." & fmt & "." & PointDelta(curve, iPt)
+        Dim arrow As New ArrowObj(Color.Black, 8, x, y, curve.Points(iPt).X, curve.Points(iPt).Y)
+        arrow.Location.CoordinateFrame = frame
+        zgControl.GraphPane.GraphObjList.Add(txt)
+        zgControl.GraphPane.GraphObjList.Add(arrow)
+    End Sub
+
+    ''' <summary>
+    ''' The lines that the format asks for, joined by vbCrLf: 1 the comment, 2 the point's value, 4
+    ''' its delta time.
+    ''' </summary>
+    Private Function CommentText(ByVal curve As CurveItem, ByVal iPt As Integer, ByVal cmt As String, ByVal fmt As UShort) As String
+        Dim lines As New List(Of String)
+        If (fmt And 1) <> 0 Then lines.Add(cmt)
+        If (fmt And 2) <> 0 Then lines.Add(PointValue(curve, iPt))
+        If (fmt And 4) <> 0 Then lines.Add(DeltaToHMS(PointDelta(curve, iPt), 1))
+        Return String.Join(vbCrLf, lines)
+    End Function
+
+    ''' <summary>
+    ''' The comment of a text, its first line when its format holds one.
+    ''' </summary>
+    Private Function CommentOf(ByVal txt As TextObj) As String
+        If (Val(txt.Tag.Split(".")(1)) And 1) = 0 Then Return ""
+        Return Split(txt.Text, vbCrLf)(0)
+    End Function
+
+    Private Function PointValue(ByVal curve As CurveItem, ByVal iPt As Integer) As String
+        If curve.IsY2Axis Then Return curve.Points(iPt).Y.ToString(DecFormat) & " " & TempUnits(My.Settings.myDisplayUnits)
+        Return curve.Points(iPt).Y.ToString(DecFormat) & " " & PressUnits(My.Settings.myDisplayUnits)
+    End Function
+
+    ''' <summary>
+    ''' The point's time in whole seconds after the first sample of its own file, which does not
+    ''' change when the file is moved or the time units change.
+    ''' </summary>
+    Private Function PointDelta(ByVal curve As CurveItem, ByVal iPt As Integer) As UInteger
+        Return CUInt((curve.Points(iPt).X - curve.Points(0).X) * TimeScale)
     End Function
 
     ''' <summary>
@@ -880,6 +1030,36 @@ Public Class frmChart
     End Sub
 
     ''' <summary>
+    ''' Shows the comment under the mouse, text or arrow, in frmComment; Save rewrites its lines and
+    ''' the format in its Tag.
+    ''' </summary>
+    Private Sub EditComment()
+        Dim pane As GraphPane = zgControl.GraphPane
+        Dim ind As Integer = zgControl.MouseOverObject
+        If TypeOf pane.GraphObjList(ind) Is ArrowObj Then ind -= 1
+        Dim txt As TextObj = pane.GraphObjList(ind)
+        Dim tag() As String = txt.Tag.Split(".")
+        Dim curve As CurveItem = pane.CurveList(CInt(tag(0)))
+        Dim iPt As Integer = DeltaToIndex(curve, Val(tag(2)))
+        Dim cmt As String = CommentOf(txt)
+        Dim fmt As UShort = Val(tag(1))
+        If Not AskComment(curve, iPt, cmt, fmt) Then Exit Sub
+        txt.Text = CommentText(curve, iPt, cmt, fmt)
+        txt.Tag = tag(0) & "." & fmt & "." & tag(2)
+        zgControl.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' The first point of curve that lies delta seconds or more after the curve's first point.
+    ''' </summary>
+    Private Function DeltaToIndex(ByVal curve As CurveItem, ByVal delta As UInteger) As Integer
+        For iPt As Integer = 0 To curve.NPts - 1
+            If PointDelta(curve, iPt) >= delta Then Return iPt
+        Next
+        Return curve.NPts - 1
+    End Function
+
+    ''' <summary>
     ''' Writes one XML comment file per data file, named by replacing the last three characters:
     ''' "LOG.DT0" becomes "LOG.CT0". The old file is deleted first, so a file whose comments were
     ''' all deleted ends up with no comment file.
@@ -975,6 +1155,28 @@ Public Class frmChart
             End If
         Next
     End Sub
+    ''' <summary>
+    ''' Draws again the comments of each drawn file whose LoadCmtFile entry is True, from the comment
+    ''' file that SaveAnnotationComments wrote: each arrow on its sample of the file's pressure or
+    ''' temperature curve, each text where x and y put it in the current axis ranges.
+    ''' </summary>
+    Private Sub AnnotateExistingComments()
+        For l As Integer = 0 To dtFile.Count - 1
+            Dim ctName As String = Microsoft.VisualBasic.Left(dtFile(l), Len(dtFile(l)) - 3) & "CT" & Microsoft.VisualBasic.Right(dtFile(l), 1)
+            If LoadCmtFile(frmOpenFiles.clstOpenFiles.CheckedIndices(l)) And System.IO.File.Exists(ctName) Then
+                Dim doc As New XmlDocument
+                doc.Load(ctName)
+                For Each cmt As XmlNode In doc.SelectNodes("/Annotation/Comments/Comment")
+                    Dim curve As CurveItem = myPane.CurveList(l * 2 + CInt(cmt("series").InnerText))
+                    Dim y As Double = Ymin + CDbl(cmt("y").InnerText) * ydiff
+                    If curve.IsY2Axis Then y = Y2min + CDbl(cmt("y").InnerText) * y2diff
+                    AddComment(curve, DeltaToIndex(curve, Val(cmt("delta").InnerText)), cmt("cmt").InnerText, Val(cmt("fmt").InnerText), Xmin + CDbl(cmt("x").InnerText) * xdiff, y)
+                Next
+            End If
+        Next
+        zgControl.Refresh()
+    End Sub
+
     Private Sub SaveChartAsXMLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveChartAsXMLToolStripMenuItem.Click
         SaveXMLDialog.Title = "Save Chart as XML File"
         Dim filename As String        'Create a variable to store the file name in
@@ -1017,6 +1219,7 @@ Public Class frmChart
         Dim rc As Integer = zgControl.ReadMasterPane(filename) ' Read the master pane from XML file
 
         If rc <> 0 Then
+            myPane = zgControl.GraphPane                                'Later redraws go to the pane that was read
             MsgBox(filename & vbCrLf & "Loaded", MsgBoxStyle.Information, "File Loaded")
         Else
             MsgBox("Error Loading File:" & vbCrLf & filename & vbCrLf, MsgBoxStyle.Critical, "Error Loading File")
