@@ -466,6 +466,8 @@ Public Class frmChart
                 FS.Close()
                 Exit Sub
             End If
+            BR.Close()
+            FS.Close()
 
             'Put current file data into list for plotting & annotations
             ind = l + 1

@@ -12,6 +12,7 @@ Module Helpers
     Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "cydaTo.Tests")
     ''' <summary>Captions of the dialogs answered so far.</summary>
     Public ReadOnly Answered As New List(Of String)
+    Private ReadOnly Tickers As New List(Of Timer)
 
     ''' <summary>
     ''' Writes a .DT0 file: serial at 0, header sample count at 0x68, battery-on time at 0x80, the
@@ -26,6 +27,7 @@ Module Helpers
                       Optional ByVal endBlock As Boolean = False) As String
         Directory.CreateDirectory(Dir)
         Dim file As String = Path.Combine(Dir, name)
+        IO.File.Delete(Left(file, Len(file) - 3) & "CT" & Right(file, 1))
         Dim scale As Double = If(serial.StartsWith("P"), 256, 1)
         Using bw As New BinaryWriter(New FileStream(file, FileMode.Create))
             bw.Write(New Byte(&H97) {})
@@ -97,6 +99,8 @@ Module Helpers
         MoveFileNum = 0
         StartMove = False
         Answered.Clear()
+        Tickers.ForEach(Sub(t) t.Dispose())
+        Tickers.Clear()
         Dim frm As frmChart = Global.cydaTo.My.MyProject.Forms.frmChart
         If Command() <> "" Then Answer(AddressOf PressOK)
         frm.Show()
@@ -146,6 +150,7 @@ Module Helpers
         Dim pending As New Queue(Of Action(Of Form))(actions)
         Dim seen As New HashSet(Of Form)
         Dim ticker As New Timer With {.Interval = 50}
+        Tickers.Add(ticker)
         AddHandler ticker.Tick, Sub()
                                      Dim top As Form = Nothing
                                      For Each f As Form In Application.OpenForms
