@@ -46,7 +46,10 @@ Public Class frmGraphSettings
 
 #Region "Cancel Button"
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        ' Settings are left untouched; the designer gives this button DialogResult.Cancel.
+        ' Settings are left untouched; the designer gives this button DialogResult.Cancel. The units
+        ' that cboDisplayUnits set go back to the saved ones (pairs by unit, gauge then absolute).
+        SIUnits = My.Settings.myDisplayUnits \ 2
+        PRType = My.Settings.myDisplayUnits Mod 2
         Me.Close() 'We aren't changing/saving any settings
     End Sub
 #End Region 'Cancel Button

@@ -45,7 +45,6 @@ Partial Class frmSelectMoveFile
         Me.nudFileNum.Name = "nudFileNum"
         Me.nudFileNum.Size = New System.Drawing.Size(60, 20)
         Me.nudFileNum.TabIndex = 1
-        Me.nudFileNum.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nudFileNum.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'btnOK

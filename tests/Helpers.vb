@@ -54,7 +54,7 @@ Module Helpers
             If endBlock Then
                 bw.Write(Text.Encoding.ASCII.GetBytes("<US>"))
                 bw.Write(New Byte(5) {})
-                bw.Write(CUShort(16))
+                bw.Write(CUShort(18))
                 bw.Write(CUShort(0))
                 bw.Write(Text.Encoding.ASCII.GetBytes("<UE>"))
             End If

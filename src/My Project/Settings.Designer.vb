@@ -12,6 +12,18 @@ Namespace My
             End Get
         End Property
 
+        ''' <summary>
+        ''' Mono writes a setting that was only read from its default as an empty value, which a
+        ''' String setting reads back in place of its default; setting each value to itself before
+        ''' saving writes every value in full.
+        ''' </summary>
+        Public Overrides Sub Save()
+            For Each value As Global.System.Configuration.SettingsPropertyValue In Me.PropertyValues
+                value.PropertyValue = value.PropertyValue
+            Next
+            MyBase.Save()
+        End Sub
+
         <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("13.48851")> _
         Public Property myAtm() As Decimal
             Get
