@@ -735,6 +735,7 @@ Public Class frmChart
 
                     'Find curve that the selected arrowhead belongs to
                     CurveIndex = -1                           'Set CurveIndex to -1 (not found) 
+                    nearestObj = Nothing                      'FindNearestPoint takes it as a CurveItem, not the arrow found above
                     For ind = 0 To pane.CurveList.Count - 1  'step through curves
                         curve = pane.CurveList(ind)
                         If pane.FindNearestPoint(New PointF(Xvalue, Yvalue), pane.CurveList(ind), nearestObj, ptIndex) _

@@ -104,23 +104,37 @@ Public Class CommentTests
         Assert.IsType(Of LineObj)(objs(0))
     End Sub
 
+    ''' <summary>Presses at from, moves to, releases: MouseDownEvent, MouseMoveEvent and MouseUpEvent.</summary>
+    Sub Drag(ByVal frm As frmChart, ByVal from As Point, ByVal [to] As Point)
+        MoveTo(frm, from)
+        Assert.True(CallPrivate(frm, "MouseDownEvent", frm.zgControl, Mouse(from, 1)))
+        Assert.True(MoveTo(frm, [to]))
+        CallPrivate(frm, "MouseUpEvent", frm.zgControl, Mouse([to], 1))
+    End Sub
+
     <Fact>
-    Sub DraggingATextKeepsTheArrowheadOnItsPoint()
+    Sub DraggingATextKeepsItsArrowheadAndDraggingAnArrowheadFollowsTheCurve()
         Dim frm As frmChart = TwoFiles()
         Comment(frm, 1, 6, "Hot", False, False)
         Dim pane As GraphPane = frm.zgControl.GraphPane
         Dim head As New PointF(pane.GraphObjList(2).Location.X2, pane.GraphObjList(2).Location.Y2)
         Dim start As Point = TextPixel(frm, 1)
-        MoveTo(frm, start)
-        Assert.True(CallPrivate(frm, "MouseDownEvent", frm.zgControl, Mouse(start, 1)))
-        Assert.True(MoveTo(frm, New Point(start.X - 60, start.Y + 30)))
-        CallPrivate(frm, "MouseUpEvent", frm.zgControl, Mouse(New Point(start.X - 60, start.Y + 30), 1))
+        Dim [to] As New Point(start.X + 80, start.Y + 30)
+        Drag(frm, start, [to])
         Dim x, x2, y, y2 As Double
-        pane.ReverseTransform(New PointF(start.X - 60, start.Y + 30), x, x2, y, y2)
+        pane.ReverseTransform([to], x, x2, y, y2)
         Assert.Equal(x, pane.GraphObjList(1).Location.X, 6)
         Assert.Equal(y2, pane.GraphObjList(1).Location.Y, 6)
         Assert.Equal(head.X, pane.GraphObjList(2).Location.X2, 4)
         Assert.Equal(head.Y, pane.GraphObjList(2).Location.Y2, 4)
+
+        ' The arrowhead is taken just up its shaft, which rises straight from the point.
+        Comment(frm, 0, 3, "", True, True)
+        Drag(frm, PixelOf(pane, pane.CurveList(0), 3) - New Size(0, 3), PixelOf(pane, pane.CurveList(0), 6))
+        Assert.Equal(pane.CurveList(0).Points(6).X, pane.GraphObjList(4).Location.X2, 6)
+        Assert.Equal(160, pane.GraphObjList(4).Location.Y2, 4)
+        Assert.Equal("0.6.60", pane.GraphObjList(3).Tag)
+        Assert.Equal("160.0000 Psig" & vbCrLf & "00:01:00", CType(pane.GraphObjList(3), TextObj).Text)
     End Sub
 
     <Fact>

@@ -98,6 +98,7 @@ Module Helpers
         LoadCmtFile.Clear()
         MoveFileNum = 0
         StartMove = False
+        _isDragging = False
         Answered.Clear()
         Tickers.ForEach(Sub(t) t.Dispose())
         Tickers.Clear()
