@@ -3,8 +3,7 @@ Imports cydaTo
 Public Class ChartXmlTests
     <Fact>
     Sub SavedChartOpensInANewWindowWithItsCurvesAndComment()
-        Dim frm As frmChart = NewChart()
-        Draw(frm, StrainFile("A.DT0", 1000000), PressureFile("B.DT0", 1000300))
+        Dim frm As frmChart = TwoFiles()
         Dim pane As GraphPane = frm.zgControl.GraphPane
         Dim pt As PointF = pane.GeneralTransform(pane.CurveList(0).Points(4).X, pane.CurveList(0).Points(4).Y, CoordType.AxisXYScale)
         Answer(Sub(f)

@@ -41,12 +41,6 @@ Public Class CommentTests
         Return Point.Round(p)
     End Function
 
-    Function TwoFiles() As frmChart
-        Dim frm As frmChart = NewChart()
-        Draw(frm, StrainFile("A.DT0", 1000000), PressureFile("B.DT0", 1000300))
-        Return frm
-    End Function
-
     <Fact>
     Sub DoubleClickAddsATextAndItsArrowOnThePoint()
         Dim frm As frmChart = TwoFiles()

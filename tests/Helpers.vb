@@ -134,6 +134,13 @@ Module Helpers
         CallPrivate(frm, "OpenToolStripMenuItem_Click", Nothing, EventArgs.Empty)
     End Sub
 
+    ''' <summary>A new start with a strain tool's A.DT0 and, 300 s later, a pressure tool's B.DT0 drawn.</summary>
+    Function TwoFiles() As frmChart
+        Dim frm As frmChart = NewChart()
+        Draw(frm, StrainFile("A.DT0", 1000000), PressureFile("B.DT0", 1000300))
+        Return frm
+    End Function
+
     Sub PressOK(ByVal f As Form)
         f.DialogResult = DialogResult.OK
     End Sub

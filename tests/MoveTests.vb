@@ -5,8 +5,7 @@ Public Class MoveTests
     Dim pane As GraphPane
 
     Sub New()
-        frm = NewChart()
-        Draw(frm, StrainFile("A.DT0", 1000000), PressureFile("B.DT0", 1000300))
+        frm = TwoFiles()
         pane = frm.zgControl.GraphPane
     End Sub
 

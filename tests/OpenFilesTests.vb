@@ -31,10 +31,8 @@ Public Class OpenFilesTests
 
     <Fact>
     Sub RemoveDropsAFileAndCancelLeavesTheChart()
-        Dim frm As frmChart = NewChart()
-        Dim strain As String = StrainFile("A.DT0", 1000000)
-        Dim press As String = PressureFile("B.DT0", 1000300)
-        Draw(frm, strain, press)
+        Dim frm As frmChart = TwoFiles()
+        Dim press As String = Path.Combine(Dir, "B.DT0")
         Answer(Sub(f)
                    Dim dlg As frmOpenFiles = f
                    dlg.clstOpenFiles.SelectedIndex = 0
