@@ -64,20 +64,19 @@ Module Helpers
 
     ''' <summary>Ten samples, 10 s apart, of a strain tool, pressure 100 + 10n and temperature 50 + n.</summary>
     Function StrainFile(ByVal name As String, ByVal batteryOn As UInteger) As String
-        Return WriteDT0(name, "S1234", batteryOn, Seq(Function(n) 1000 + 10 * n), Seq(Function(n) 100 + 10 * n), Seq(Function(n) 50 + n))
+        Return WriteDT0(name, "S1234", batteryOn, Array.ConvertAll(Ramp(1000, 10), Function(t) CUInt(t)), Ramp(100, 10), Ramp(50, 1))
     End Function
 
     ''' <summary>Ten samples, 10 s apart, of a pressure tool, pressure 200.5 + 10n and temperature 60.25 + n.</summary>
     Function PressureFile(ByVal name As String, ByVal batteryOn As UInteger) As String
-        Return WriteDT0(name, "P5678", batteryOn, Seq(Function(n) 5000 + 10 * n), Seq(Function(n) 200.5 + 10 * n), Seq(Function(n) 60.25 + n))
+        Return WriteDT0(name, "P5678", batteryOn, Array.ConvertAll(Ramp(5000, 10), Function(t) CUInt(t)), Ramp(200.5, 10), Ramp(60.25, 1))
     End Function
 
-    Function Seq(ByVal f As Func(Of Integer, Double)) As Object
+    Function Ramp(ByVal first As Double, ByVal stepSize As Double) As Double()
         Dim d(9) As Double
         For n As Integer = 0 To 9
-            d(n) = f(n)
+            d(n) = first + n * stepSize
         Next
-        If f(0) = Int(f(0)) AndAlso f(0) >= 1000 Then Return Array.ConvertAll(d, Function(v) CUInt(v))
         Return d
     End Function
 
