@@ -439,6 +439,8 @@ Public Class frmChart
                     MsgBox("Error reading file: " & DT0.File, MsgBoxStyle.Critical, "File Error")
                     DT0.File = ""
                     SetDT0Defaults(DT0)
+                    lblMessage.Text = ""
+                    Exit Sub
                 End If
             End If
 
@@ -597,6 +599,7 @@ Public Class frmChart
         Dim LineXvalue As Double = Xmin + ((Xmax - Xmin) / 2)
         Dim m1 As ZedGraph.LineObj = New ZedGraph.LineObj(Color.Black, LineXvalue, myPane.YAxis.Scale.Min, LineXvalue, myPane.YAxis.Scale.Max)
         m1.Line.Style = Drawing2D.DashStyle.Dash
+        m1.ZOrder = ZOrder.E_BehindCurves                               'Behind the curves, so a point under it still shows its value
         myPane.GraphObjList.Add(m1)
 
         'Setup scroll/zoom

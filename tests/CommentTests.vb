@@ -171,10 +171,17 @@ Public Class CommentTests
         Assert.Equal("Kept", CType(frm.zgControl.GraphPane.GraphObjList(1), TextObj).Text)
     End Sub
 
+    ''' <summary>
+    ''' The mouse rests on a sample: the control's own MouseMove runs MouseMoveEvent, which brings
+    ''' the delta marker under the mouse, then ZedGraph's point-value lookup, which fills the tooltip.
+    ''' </summary>
     <Fact>
     Sub PointValueShowsCurveValueAndTime()
         Dim frm As frmChart = TwoFiles()
         Dim pane As GraphPane = frm.zgControl.GraphPane
-        Assert.Equal("T(2): 149.4500 F" & vbCrLf & "Time: 0.0972", CallPrivate(frm, "MyPointValueEvent", frm.zgControl, pane, pane.CurveList(3), 5))
+        Dim pt As Point = PixelOf(pane, pane.CurveList(3), 5)
+        CallPrivate(frm.zgControl, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, pt.X, pt.Y, 0))
+        Dim tip As ToolTip = GetType(ZedGraphControl).GetField("pointToolTip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm.zgControl)
+        Assert.Equal("T(2): 149.4500 F" & vbCrLf & "Time: 0.0972", tip.GetToolTip(frm.zgControl))
     End Sub
 End Class

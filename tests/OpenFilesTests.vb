@@ -52,4 +52,23 @@ Public Class OpenFilesTests
         CallPrivate(frm, "OpenToolStripMenuItem_Click", Nothing, EventArgs.Empty)
         Assert.Equal(2, frm.zgControl.GraphPane.CurveList.Count)
     End Sub
+
+    <Fact>
+    Sub ARejectedFileGivesItsMessageAndTheRedrawStops()
+        Dim frm As frmChart = NewChart()
+        Dim junk As String = Path.Combine(Dir, "JUNK.DT0")
+        File.WriteAllText(junk, "junk")
+        Answer(Sub(f)
+                   Dim dlg As frmOpenFiles = f
+                   Answer(Sub(fd) ChooseFiles(fd, StrainFile("A.DT0", 1000000), junk))
+                   dlg.btnAdd.PerformClick()
+                   Answer(AddressOf PressOK, AddressOf PressOK)
+                   dlg.btnUpdate.PerformClick()
+               End Sub)
+        CallPrivate(frm, "OpenToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(2, Answered.Where(Function(t) t = "File Error").Count)
+        Assert.True(frm.Visible)
+        Assert.Equal("", frm.lblMessage.Text)
+        Assert.Equal({"P(1)", "T(1)"}, frm.zgControl.GraphPane.CurveList.Select(Function(c) c.Label.Text))
+    End Sub
 End Class
