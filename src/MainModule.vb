@@ -636,7 +636,7 @@ Module MainModule
         Try
             br.BaseStream.Position = &H7C
             Dim tempD As Single = br.ReadSingle()
-            MaxD = tempD * 3600
+            If tempD * 3600 > 0 And tempD * 3600 < 100000 Then MaxD = tempD * 3600
             If MaxD > 0 And MaxD < 100000 Then Exit Try
             bData = New Byte(10) {}
             fs.Seek(0, SeekOrigin.End)
@@ -817,7 +817,7 @@ Module MainModule
                 SampCnt = SampCnt + 1
             End If
         Next
-        If SampCnt > 0 Then
+        If NSamp > 1 Then
             SampCnt = SampCnt + 1
             prgTab(ProgCnt).sr = TheSR
             prgTab(ProgCnt).ns = SampCnt

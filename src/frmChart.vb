@@ -113,7 +113,7 @@ Public Class frmChart
         'Read display units on command line
         If NumArgs >= 3 Then
             ' Display units range 0 to 5; anything else falls back to 0.
-            My.Settings.myDisplayUnits = ArgArray(3)
+            My.Settings.myDisplayUnits = Val(ArgArray(3))
         End If
         If My.Settings.myDisplayUnits < 0 Or My.Settings.myDisplayUnits > 5 Then
             My.Settings.myDisplayUnits = 0
@@ -138,7 +138,7 @@ Public Class frmChart
 
         'Read Atmospheric Pressure from command line
         If NumArgs >= 4 Then
-            AtmPress = ArgArray(4)                                      'Read in atmospheric pressure and balidate that it is valid
+            AtmPress = Val(ArgArray(4))                                      'Read in atmospheric pressure and balidate that it is valid
         End If
         ' AtmPress starts at 0, so without a fourth argument, or with a value outside (0, 100],
         ' the default for the unit code is used.
@@ -407,8 +407,8 @@ Public Class frmChart
         ' it can never go below zero. When a backward move is larger than the file's delta, the
         ' file is pinned at 0 and every other file is pushed forward by the excess instead.
         ' Example: delta 20 s, offset -0.5 minutes gives 30 s; 30 > 20, so this file goes to 0 and
-        ' the others gain 10 s.
-        If MoveFileNum > 0 Then                                         'Use a value greater than zero to start the amount that will allow you yo move backwards
+        ' the others gain 10 s. A number past the checked files, after fewer are checked, is not applied.
+        If MoveFileNum > 0 And MoveFileNum <= frmOpenFiles.clstOpenFiles.CheckedItems.Count Then    'Use a value greater than zero to start the amount that will allow you yo move backwards
             If MoveXOffset(MoveFileNum - 1) < 0 Then                                          'If move X is negative
                 If Math.Abs(Int(MoveXOffset(MoveFileNum - 1) * TimeScale)) > delta(MoveFileNum - 1) Then    'Is the amount backwards move too big?
                     For l = 0 To frmOpenFiles.clstOpenFiles.CheckedItems.Count - 1      'Move the other files forward, limit indexing
@@ -507,8 +507,8 @@ Public Class frmChart
             ' Pressure then temperature is added for each file, so file l owns curves 2l and 2l+1.
             ' The Tag holds that index, and the comment tags rely on it. Legend names look like
             ' "P(1)" and "T(1)".
-            li = myPane.AddCurve("P" & ts, listP(l), PColor(l), SymbolType.None)
-            li = myPane.AddCurve("T" & ts, listT(l), TColor(l), SymbolType.None)
+            li = myPane.AddCurve("P" & ts, listP(l), PColor(frmOpenFiles.clstOpenFiles.CheckedIndices(l)), SymbolType.None)
+            li = myPane.AddCurve("T" & ts, listT(l), TColor(frmOpenFiles.clstOpenFiles.CheckedIndices(l)), SymbolType.None)
             li.IsY2Axis = True
             myPane.CurveList(l * 2).Tag = l * 2                     'Set index to primary curve
             myPane.CurveList(l * 2 + 1).Tag = l * 2 + 1             'set index to secondary curve
@@ -748,9 +748,9 @@ Public Class frmChart
                         End If
                     Next
 
-                    'Arrowhead on a curve of the wrong axis is not moved
+                    'Arrowhead on no curve, or on a curve of the wrong axis, is not moved
                     ObjType = "Arrow"
-                    If pane.CurveList(CurveIndex).IsY2Axis And AxisCorr.CoordinateFrame = ZedGraph.CoordType.AxisXYScale Or _
+                    If CurveIndex < 0 OrElse pane.CurveList(CurveIndex).IsY2Axis And AxisCorr.CoordinateFrame = ZedGraph.CoordType.AxisXYScale OrElse _
                     Not pane.CurveList(CurveIndex).IsY2Axis And AxisCorr.CoordinateFrame = ZedGraph.CoordType.AxisXY2Scale Then
                         ObjType = ""                            'change objType to NOT AN ARROW OBJECT (prevent error encountered in mouse move event)
                         zgControl.Cursor = Cursors.Default
@@ -762,6 +762,7 @@ Public Class frmChart
                 End If
             End If
         End If
+        g.Dispose()
         ' A drag of a comment is not also a ZedGraph zoom or pan.
         Return _isDragging
     End Function
@@ -988,7 +989,7 @@ Public Class frmChart
         Next
 
         'Allow for more than two files to be moved
-        If MoveFileNum = 0 Or frmOpenFiles.clstOpenFiles.CheckedItems.Count Then MoveFileNum = 1
+        If MoveFileNum = 0 Or MoveFileNum > frmOpenFiles.clstOpenFiles.CheckedItems.Count Then MoveFileNum = 1
         ' nudFileNum is 1-based and limited to the number of checked files.
         frmSelectMoveFile.nudFileNum.Value = MoveFileNum
         frmSelectMoveFile.nudFileNum.Maximum = frmOpenFiles.clstOpenFiles.CheckedItems.Count

@@ -14,7 +14,7 @@ Public Class frmComment
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        Dim i As UInt16 = 0
+        Dim i As Integer = 0
         Dim FileContent() As String
 
 

@@ -122,6 +122,15 @@ Public Class CommentTests
         Assert.Equal(head.X, pane.GraphObjList(2).Location.X2, 4)
         Assert.Equal(head.Y, pane.GraphObjList(2).Location.Y2, 4)
 
+        ' Zoomed in so that the arrowhead is off the chart, its arrow is taken and stays.
+        Dim xMin As Double = pane.XAxis.Scale.Min
+        pane.XAxis.Scale.Min = head.X + (x - head.X) / 4
+        frm.zgControl.Refresh()
+        Drag(frm, ArrowPixel(frm, 2), [to])
+        Assert.Equal(head.X, pane.GraphObjList(2).Location.X2, 4)
+        pane.XAxis.Scale.Min = xMin
+        frm.zgControl.Refresh()
+
         ' The arrowhead is taken just up its shaft, which rises straight from the point.
         Comment(frm, 0, 3, "", True, True)
         Drag(frm, PixelOf(pane, pane.CurveList(0), 3) - New Size(0, 3), PixelOf(pane, pane.CurveList(0), 6))

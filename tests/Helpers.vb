@@ -86,6 +86,8 @@ Module Helpers
     ''' message is answered).
     ''' </summary>
     Function NewChart() As frmChart
+        ' Mono's Reset changes only settings already read, so one is read first.
+        Dim read As Decimal = Global.cydaTo.My.MySettings.Default.myAtm
         Global.cydaTo.My.MySettings.Default.Reset()
         Global.cydaTo.My.MyProject.Forms.frmChart = Nothing
         Global.cydaTo.My.MyProject.Forms.frmOpenFiles = Nothing

@@ -133,6 +133,14 @@ Public Class MainModuleTests
                 Assert.Equal(60UI, GetMaxDelta(fs, New BinaryReader(fs), ""))
             End Using
         Next
+        ' An unset hours field (all bytes 0xFF) also leaves the span to the records.
+        Using fs As New FileStream(WriteDT0("N.DT0", "S1", 0, times, vals, vals), FileMode.Open, FileAccess.ReadWrite)
+            fs.Position = &H7C
+            fs.Write(New Byte() {255, 255, 255, 255}, 0, 4)
+            Dim em As String = ""
+            Assert.Equal(60UI, GetMaxDelta(fs, New BinaryReader(fs), em))
+            Assert.Equal("", em)
+        End Using
     End Sub
 
     <Fact>

@@ -3,6 +3,7 @@ Imports cydaTo
 Public Class MoveTests
     Dim frm As frmChart
     Dim pane As GraphPane
+    Dim shownFile As Decimal
 
     Sub New()
         frm = TwoFiles()
@@ -24,6 +25,7 @@ Public Class MoveTests
             Answer(Sub(f)
                        Dim dlg As frmSelectMoveFile = f
                        Assert.Equal(2, dlg.nudFileNum.Maximum)
+                       shownFile = dlg.nudFileNum.Value
                        If fileNum = 0 Then
                            dlg.btnCancel.PerformClick()
                        Else
@@ -43,6 +45,20 @@ Public Class MoveTests
         Dim travel As Double = MoveAt(0.07, "complete", 2) - start
         Assert.Equal(0.05, travel, 3)
         Assert.Equal(x0 + Int(travel * 3600) / 3600, frm.zgControl.GraphPane.CurveList(2).Points(0).X, 9)
+        Assert.Equal(0.0, frm.zgControl.GraphPane.CurveList(0).Points(0).X)
+
+        ' The next move offers the file moved last.
+        MoveAt(0.02, "start")
+        MoveAt(0.07, "complete", 0)
+        Assert.Equal(2, shownFile)
+
+        ' With the first file unchecked, the moved file is drawn alone.
+        Answer(Sub(f)
+                   CType(f, frmOpenFiles).clstOpenFiles.SetItemChecked(0, False)
+                   CType(f, frmOpenFiles).btnUpdate.PerformClick()
+               End Sub)
+        CallPrivate(frm, "OpenToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        Assert.Equal({"P(1)", "T(1)"}, frm.zgControl.GraphPane.CurveList.Select(Function(c) c.Label.Text))
         Assert.Equal(0.0, frm.zgControl.GraphPane.CurveList(0).Points(0).X)
     End Sub
 
