@@ -118,22 +118,22 @@ Public Class frmChart
         If My.Settings.myDisplayUnits < 0 Or My.Settings.myDisplayUnits > 5 Then
             My.Settings.myDisplayUnits = 0
         End If
-        SIUnits = 1
-        PRType = 1
-        ' Codes 4–5 use SIUnits 2 with a default of 0.93, codes 2–3 use SIUnits 1 with 93, and
-        ' codes 0–1 use SIUnits 0 with 13.48851. Even codes set PRType 0.
+        SIUnits = Metric
+        PRType = Absolute
+        ' Codes 4–5 use Bar with a default of 0.93, codes 2–3 use Metric with 93, and codes 0–1
+        ' use Imperial with 13.48851. Even codes are Gauge.
         If My.Settings.myDisplayUnits >= 4 Then
-            SIUnits = 2
+            SIUnits = Bar
             AtmDefault = 0.93
         ElseIf My.Settings.myDisplayUnits >= 2 Then         'cahnge back from kiloPa to hPA
-            SIUnits = 1
-            AtmDefault = 93
+            SIUnits = Metric
+            AtmDefault = fAtmRedDeer
         Else
-            SIUnits = 0
+            SIUnits = Imperial
             AtmDefault = 13.48851
         End If
         If My.Settings.myDisplayUnits = 4 Or My.Settings.myDisplayUnits = 2 Or My.Settings.myDisplayUnits = 0 Then
-            PRType = 0
+            PRType = Gauge
         End If
 
         'Read Atmospheric Pressure from command line

@@ -21,16 +21,16 @@ Public Class frmGraphSettings
         ' The display index pairs are 0/1 psi, 2/3 kPa and 4/5 bar, with even indices gauge and
         ' odd indices absolute. This must match the item order in cboDisplayUnits.
         If My.Settings.myDisplayUnits = 0 Or My.Settings.myDisplayUnits = 1 Then 'Psi
-            SIUnits = 0
+            SIUnits = Imperial
         ElseIf My.Settings.myDisplayUnits = 2 Or My.Settings.myDisplayUnits = 3 Then 'kPa
-            SIUnits = 1
+            SIUnits = Metric
         ElseIf My.Settings.myDisplayUnits = 4 Or My.Settings.myDisplayUnits = 5 Then 'Bar
-            SIUnits = 2
+            SIUnits = Bar
         End If
 
         If My.Settings.myDisplayUnits = 0 Or My.Settings.myDisplayUnits = 2 Or My.Settings.myDisplayUnits = 4 Then 'Gauge
             nudAtm.Enabled = False
-            PRType = 0
+            PRType = Gauge
         End If
 
         'Get the Annotation Font Info
@@ -125,50 +125,50 @@ Public Class frmGraphSettings
         Dim oAtm As Single = nudAtm.Value
         Dim fac As Single = 1.0F
         ' Psi is multiplied by 6.894757 and bar by 100 to reach kPa; kPa keeps a factor of 1.
-        If oSIUnits = 0 Then
-            fac = 6.894757F
-        ElseIf oSIUnits = 2 Then
+        If oSIUnits = Imperial Then
+            fac = ImperialToMetric
+        ElseIf oSIUnits = Bar Then
             fac *= 100.0F
         End If
         newAtm = oAtm * fac
 
         ' These defaults apply if the index matches none of the branches below, so the unit falls
         ' back to kPa absolute.
-        SIUnits = 1
-        PRType = 1
+        SIUnits = Metric
+        PRType = Absolute
 
         'Calculate the current index / temp table to use
         'Psi, kPa or Bar
         If cboDisplayUnits.SelectedIndex = 0 Then 'Psi Gauge
-            SIUnits = 0
-            PRType = 0
+            SIUnits = Imperial
+            PRType = Gauge
         ElseIf cboDisplayUnits.SelectedIndex = 1 Then 'Psi absolute
-            SIUnits = 0
-            PRType = 1
+            SIUnits = Imperial
+            PRType = Absolute
         ElseIf cboDisplayUnits.SelectedIndex = 2 Then 'kPa gauge
-            SIUnits = 1
-            PRType = 0
+            SIUnits = Metric
+            PRType = Gauge
         ElseIf cboDisplayUnits.SelectedIndex = 3 Then 'kPa absolute
-            SIUnits = 1
-            PRType = 1
+            SIUnits = Metric
+            PRType = Absolute
         ElseIf cboDisplayUnits.SelectedIndex = 4 Then 'bar gauge
-            SIUnits = 2
-            PRType = 0
+            SIUnits = Bar
+            PRType = Gauge
         ElseIf cboDisplayUnits.SelectedIndex = 5 Then 'bar absolute
-            SIUnits = 2
-            PRType = 1
+            SIUnits = Bar
+            PRType = Absolute
         End If
 
-        If PRType = 0 Then
+        If PRType = Gauge Then
             nudAtm.Enabled = False
         Else
             nudAtm.Enabled = True
         End If
         ' Dividing by the new unit's factor turns the kPa value back into the selected unit.
         fac = 1.0F
-        If SIUnits = 0 Then
-            fac = 6.894757F
-        ElseIf SIUnits = 2 Then
+        If SIUnits = Imperial Then
+            fac = ImperialToMetric
+        ElseIf SIUnits = Bar Then
             fac *= 100.0F
         End If
         newAtm /= fac
