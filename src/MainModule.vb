@@ -1042,7 +1042,6 @@ Module MainModule
     ''' </summary>
     Function CalcPoly(ByRef xt As Single, ByRef xp As Single, ByRef Coef() As Double, ByRef nP As Short, ByRef nT As Short) As Single
 
-        Dim FinalResult As Single = 0
         Dim n, m, counter As Integer
         ' The Integer assignment rounds, so 26 gives 5 and only 25 coefficients are used.
         Dim NumCols As Integer = Math.Sqrt(nP)
@@ -1059,8 +1058,7 @@ Module MainModule
             Next counter
             TempY = xp * TempY + TempX
         Next n
-        FinalResult = TempY
-        Return FinalResult
+        Return TempY
     End Function
     ''' <summary>
     ''' press is ByRef, so the caller's variable changes too. Absolute adds the myAtm setting. Bar
@@ -1069,8 +1067,7 @@ Module MainModule
     Function ConvertPressure(ByRef press As Single) As Single
         If PRType = Absolute Then press = press + Convert.ToSingle(My.Settings.myAtm)
         If SIUnits = Bar Then press = press / 100
-        Dim convertedPress As Single = press
-        Return convertedPress
+        Return press
     End Function
 
     ''' <summary>
@@ -1079,8 +1076,7 @@ Module MainModule
     ''' </summary>
     Function ConvertTemperature(ByRef temp As Single) As Single
         If SIUnits = Imperial Then temp = (temp * (9.0 / 5.0)) + 32.0
-        Dim convertedTemp As Single = temp  'Decode temperature column into temperature
-        Return convertedTemp
+        Return temp
     End Function
 
     ''' <summary>
@@ -1094,8 +1090,7 @@ Module MainModule
         Dim ovLocalTimeOffset As Long
 
         ovLocalTimeOffset = (DateTime.Now - DateTime.UtcNow).TotalSeconds
-        Dim tobj As Object = DateAdd("s", (LongDate + ovLocalTimeOffset), "1970, 1, 1")
-        Dim objTemp As String = tobj.ToString
+        Dim objTemp As String = DateAdd("s", (LongDate + ovLocalTimeOffset), "1970, 1, 1").ToString
         If DateOnly = True Then
             objTemp = Left(objTemp, 10)
         End If
@@ -1125,21 +1120,18 @@ Module MainModule
     ''' </summary>
     Function DeltaToHMS(ByVal RawDelta As UInteger, ByVal sps As UShort) As String
         Dim TempSecFloat As Single = (RawDelta / sps)
-        Dim TempSecShort As UShort = 0
         Dim TempMinShort As UShort = 0
         Dim TempHrsShort As UShort = 0
-        Dim TempSecs As Single = 0
         Dim TimeStampStr As String = ""
         TempHrsShort = TempSecFloat \ 3600
         TempSecFloat = TempSecFloat - (TempHrsShort * 3600)
         TempMinShort = TempSecFloat \ 60
         TempSecFloat = TempSecFloat - (TempMinShort * 60)
-        TempSecs = TempSecFloat
         TimeStampStr = TempHrsShort.ToString("00") & ":" & TempMinShort.ToString("00") & ":"
         If sps > 1 Then
-            TimeStampStr = TimeStampStr & TempSecs.ToString("00.00")
+            TimeStampStr = TimeStampStr & TempSecFloat.ToString("00.00")
         Else
-            TimeStampStr = TimeStampStr & TempSecs.ToString("00")
+            TimeStampStr = TimeStampStr & TempSecFloat.ToString("00")
         End If
         Return TimeStampStr
     End Function
@@ -1149,21 +1141,18 @@ Module MainModule
     ''' </summary>
     Function DeltaHrsToHMS(ByVal DeltaHrs As Single) As String
         Dim TempSecFloat As Single = DeltaHrs * 3600
-        Dim TempSecShort As UShort = 0
         Dim TempMinShort As UShort = 0
         Dim TempHrsShort As UShort = 0
-        Dim TempSecs As Single = 0
         Dim TimeStampStr As String = ""
         TempHrsShort = TempSecFloat \ 3600
         TempSecFloat = TempSecFloat - (TempHrsShort * 3600)
         TempMinShort = TempSecFloat \ 60
         TempSecFloat = TempSecFloat - (TempMinShort * 60)
-        TempSecs = TempSecFloat
         TimeStampStr = TempHrsShort.ToString("00") & ":" & TempMinShort.ToString("00") & ":"
         If SamplesPerSec > 1 Then
-            TimeStampStr = TimeStampStr & TempSecs.ToString("00.00")
+            TimeStampStr = TimeStampStr & TempSecFloat.ToString("00.00")
         Else
-            TimeStampStr = TimeStampStr & TempSecs.ToString("00")
+            TimeStampStr = TimeStampStr & TempSecFloat.ToString("00")
         End If
         Return TimeStampStr
     End Function
