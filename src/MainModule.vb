@@ -1011,25 +1011,25 @@ Module MainModule
             fPress = fPress / 256.0
         End If
         ' Removes the offset and scales by 0.01, e.g. raw 2500 with offset 500 gives 20.0.
-        Dim fpg As Single = ((fTemp - tco) * 0.01)
-        Dim f As Single = ((fPress - pco) * 0.01)
+        Dim xt As Single = ((fTemp - tco) * 0.01)
+        Dim xp As Single = ((fPress - pco) * 0.01)
         If NumTempCoefs < 16 Then
-            fPress = CalcPoly(fpg, f, PressCoefs, NumPressCoefs, 16)
+            fPress = CalcPoly(xt, xp, PressCoefs, NumPressCoefs, 16)
         Else
             'if a Bison or higher tool, assume fPress is in MPa already
-            fPress = CalcPoly(fpg, f, PressCoefs, NumPressCoefs, NumPressCoefs)
+            fPress = CalcPoly(xt, xp, PressCoefs, NumPressCoefs, NumPressCoefs)
         End If
         If Not StrainTool Then   'Pressure or unknown or future tool type
             ' For pressure tools the myAtm setting is subtracted here, giving gauge pressure.
             ' ConvertPressure adds it back for absolute output.
             fPress = (fPress * (CnvrtFactor)) - Convert.ToSingle(My.Settings.myAtm)
-            ' Cubic in fpg by Horner's rule, so TempCoefs must hold at least 4 entries.
-            fTemp = TempCoefs(0) + (fpg * (TempCoefs(1) + (fpg * (TempCoefs(2) + (fpg * TempCoefs(3))))))
+            ' Cubic in xt by Horner's rule, so TempCoefs must hold at least 4 entries.
+            fTemp = TempCoefs(0) + (xt * (TempCoefs(1) + (xt * (TempCoefs(2) + (xt * TempCoefs(3))))))
         Else
             ' 1 psi is 6.894757 kPa, e.g. 100 gives about 689.5. Bar output is computed in kPa
             ' here and divided later.
             fPress = fPress * CnvrtFactor
-            fTemp = CalcPoly(fpg, f, TempCoefs, NumTempCoefs, NumTempCoefs)
+            fTemp = CalcPoly(xt, xp, TempCoefs, NumTempCoefs, NumTempCoefs)
 
         End If
         ' Raw time units to hours, e.g. 28800 at 8 samples per second gives 1.0.
