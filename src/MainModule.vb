@@ -1022,7 +1022,7 @@ Module MainModule
         If Not StrainTool Then   'Pressure or unknown or future tool type
             ' For pressure tools the myAtm setting is subtracted here, giving gauge pressure.
             ' ConvertPressure adds it back for absolute output.
-            fPress = (fPress * (CnvrtFactor)) - Convert.ToSingle(My.Settings.myAtm)
+            fPress = (fPress * (CnvrtFactor)) - My.Settings.myAtm
             ' Cubic in xt by Horner's rule, so TempCoefs must hold at least 4 entries.
             fTemp = TempCoefs(0) + (xt * (TempCoefs(1) + (xt * (TempCoefs(2) + (xt * TempCoefs(3))))))
         Else
@@ -1065,7 +1065,7 @@ Module MainModule
     ''' divides kPa by 100, e.g. 1000 gives 10.
     ''' </summary>
     Function ConvertPressure(ByRef press As Single) As Single
-        If PRType = Absolute Then press = press + Convert.ToSingle(My.Settings.myAtm)
+        If PRType = Absolute Then press = press + My.Settings.myAtm
         If SIUnits = Bar Then press = press / 100
         Return press
     End Function

@@ -551,16 +551,16 @@ Public Class frmChart
         'Custom settings for axis
         If My.Settings.myTimeAuto = False Then
             _isZooming = True
-            Xmin = CDbl(My.Settings.myTimeMin)
-            Xmax = CDbl(My.Settings.myTimeMax)
+            Xmin = My.Settings.myTimeMin
+            Xmax = My.Settings.myTimeMax
         End If
         ' Auto ranges get 10% padding on each side. Example: pressure 100 to 200 becomes 90 to
         ' 210. Flat data gets no padding. A custom range disables padding and sets _isZooming.
         xtemp = (Ymax - Ymin) * 0.1
         If My.Settings.myPressAuto = False Then
             _isZooming = True
-            Ymin = CDbl(My.Settings.myPressMin)
-            Ymax = CDbl(My.Settings.myPressMax)
+            Ymin = My.Settings.myPressMin
+            Ymax = My.Settings.myPressMax
         Else
             Ymin = Ymin - xtemp
             Ymax = Ymax + xtemp
@@ -568,8 +568,8 @@ Public Class frmChart
         xtemp = (Y2max - Y2min) * 0.1
         If My.Settings.myTempAuto = False Then
             _isZooming = True
-            Y2min = CDbl(My.Settings.myTempMin)
-            Y2max = CDbl(My.Settings.myTempMax)
+            Y2min = My.Settings.myTempMin
+            Y2max = My.Settings.myTempMax
         Else
             Y2min = Y2min - xtemp
             Y2max = Y2max + xtemp
@@ -645,7 +645,6 @@ Public Class frmChart
     End Sub
 
     Private Sub zgControl_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles zgControl.MouseClick
-        Dim x As Double = e.X
     End Sub
     ''' <summary>
     ''' Clears all drag state. Returning False leaves ZedGraph's own mouse-up handling in place.
