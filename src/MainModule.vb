@@ -1084,7 +1084,7 @@ Module MainModule
     ''' at the stamp. DateOnly keeps the first 10 characters and Century = False drops the first 2,
     ''' both taken from the culture-formatted text.
     ''' </summary>
-    Public Function DateTimeStampToString(ByRef LongDate As UInteger, Optional ByRef Century As Boolean = True, Optional ByRef DateOnly As Boolean = False) As [String]
+    Public Function DateTimeStampToString(ByRef LongDate As UInteger, Optional ByRef Century As Boolean = True, Optional ByRef DateOnly As Boolean = False) As String
         ' takes 32bit unsigned number and converts to date
 
         Dim ovLocalTimeOffset As Long
